@@ -58,7 +58,7 @@ Namespace cntFkeyPanel
                 Case 1
                     For intI = 1 To 24
                         With mbtnKey(intI)
-                            .SetBounds(((intI - 1) Mod 12) * intW, 24 + ((intI - 1) \ 12) * 34, intW - 2, 32)
+                            .SetBounds(((intI - 1) Mod 12) * intW, 24 + ((intI - 1) \ 12) * 36, intW - 2, 35)
                             .Text = mcntFPstrL_NAME(intI) & vbCrLf & mcntFPstrB_NAME(intI)
                             .BackColor = mcntFPcolBColor(intI)
                             .ForeColor = mcntFPcolFColor(intI)
@@ -72,7 +72,7 @@ Namespace cntFkeyPanel
                 Case 6
                     mpbr.SetBounds(Width * 2 \ 3, 2, Width \ 3 - 4, 18)
                     mpbr.Maximum = Math.Max(mcntFPintPbar(0), 1)
-                    mpbr.Value = Math.Max(0, Math.Min(mcntFPintPbar(1), mpbr.Maximum))
+                    mpbr.Value = If(mcntFPintPbar(0) = 0, 0, Math.Max(0, Math.Min(mcntFPintPbar(1), mpbr.Maximum)))
             End Select
             Refresh()
         End Sub

@@ -183,6 +183,24 @@ Namespace Frmプリント範囲
             RaiseEvent Frmプリント範囲_Disp_New_Go()
         End Sub
 
+        ''' <summary>
+        ''' Under Mono, when the caller's main form closes while this screen is modal, the quit goes to
+        ''' the destroyed main window and the outer message loop waits for ever: once this screen's
+        ''' own loop is over, the main form is taken off Mono's thread context and the quit is posted again.
+        ''' </summary>
+        Public Shadows Function ShowDialog() As DialogResult
+            Dim typThread As Type = GetType(Application).GetNestedType("MWFThread", Reflection.BindingFlags.NonPublic)
+            ShowDialog = MyBase.ShowDialog()
+            If typThread IsNot Nothing AndAlso Application.OpenForms.Count = 0 Then
+                Dim objThread As Object = typThread.GetProperty("Current").GetValue(Nothing, Nothing)
+                Dim ctx As ApplicationContext = CType(typThread.GetProperty("Context").GetValue(objThread, Nothing), ApplicationContext)
+                If ctx IsNot Nothing AndAlso ctx.MainForm IsNot Nothing AndAlso ctx.MainForm.IsDisposed Then
+                    ctx.MainForm = Nothing
+                    Application.ExitThread()
+                End If
+            End If
+        End Function
+
         ''' <summary>Places the items in use (mintFlag 1) and the check group 1.</summary>
         Private Sub subLayout()
             Dim intI As Integer
