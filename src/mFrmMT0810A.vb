@@ -345,6 +345,8 @@ Partial Public Class mFrmMT0810A
         ' This must come before subXml_画面定義_Read, which parses mstrCommand.
         mstrCommand = Command()
         Call subXml_画面定義_Read()
+        ' An unreadable screen definition has closed the form, and FormClosed has released the objects.
+        If Me.IsDisposed Then Exit Sub
 
         gintSyoiTenpo = 0
         With gobjSname
@@ -377,6 +379,7 @@ Partial Public Class mFrmMT0810A
         Dim g_Frm買掛繰越 As Frm買掛繰越
         Dim g_Frmプリント範囲 As Frmプリント範囲.mFrmプリント範囲
 
+        If Me.IsDisposed Then Exit Sub
         g_Frm買掛繰越 = gFrm買掛繰越
 
         With g_Frm買掛繰越

@@ -14,7 +14,7 @@ Public Module Harness
     Public Messages As New List(Of String)
 
     ''' <summary>Runs the program as a child process that answers every message box with OK and prints it.</summary>
-    Public Function Main(ByVal args() As String) As Integer
+    Public Function Main() As Integer
         Dim script As New Script
         script.AnswerAlways()
         mFrmMT0810A.Main()
@@ -102,6 +102,23 @@ Public Module Harness
     ''' <summary>The open message box, if any (Mono's own form class).</summary>
     Public Function MsgBoxForm() As Form
         Return Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+    End Function
+
+End Module
+
+''' <summary>The program run as a child process (for the starts that end it with End): its printed message boxes and exit.</summary>
+Public Module Child
+
+    Public Function RunChild() As String
+        Dim psi As New Diagnostics.ProcessStartInfo("mono", """" & GetType(Child).Assembly.Location & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = AppPath}
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Using p As Diagnostics.Process = Diagnostics.Process.Start(psi)
+            Dim output As Threading.Tasks.Task(Of String) = p.StandardOutput.ReadToEndAsync()
+            If Not p.WaitForExit(60000) Then p.Kill()
+            Assert.True(p.HasExited AndAlso p.ExitCode = 0, "the program did not end by itself")
+            Return output.Result
+        End Using
     End Function
 
 End Module
