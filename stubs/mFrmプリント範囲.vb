@@ -126,7 +126,8 @@ Namespace Frmプリント範囲
             Public lblNm() As Label
         End Class
         Private mrows As New List(Of ItemRow)
-        Private mstrEntered As String
+        ' The text each box had when it was entered.
+        Private mstrEntered As New Dictionary(Of Object, String)
 
         Public Sub New()
             Text = "Frmプリント範囲"
@@ -148,7 +149,7 @@ Namespace Frmプリント範囲
                 cbo.Visible = False
                 Controls.Add(cbo)
             Next
-            AddHandler cbo店舗To.SelectionChangeCommitted, AddressOf cbo店舗From_SelectionChangeCommitted
+            AddHandler cbo店舗To.SelectedIndexChanged, AddressOf cbo店舗From_SelectedIndexChanged
         End Sub
 
         Private Sub subRow_Add(ByVal intItem As Integer, ByVal lbl As Label, ByVal txtFrom As TextBox, ByVal lblNmFrom As Label, ByVal txtTo As TextBox, ByVal lblNmTo As Label)
@@ -159,6 +160,7 @@ Namespace Frmプリント範囲
             Next
             For Each txt As TextBox In row.txt
                 If txt IsNot Nothing Then
+                    CType(txt, NnsTextBox.NnsTextBox).NnsNextFocus = True
                     AddHandler txt.Enter, AddressOf subBox_Enter
                     AddHandler txt.Validated, AddressOf subBox_Validated
                 End If
@@ -285,7 +287,8 @@ Namespace Frmプリント範囲
             Next
         End Sub
 
-        Private Sub cbo店舗From_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs) Handles cbo店舗From.SelectionChangeCommitted
+        Private Sub cbo店舗From_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbo店舗From.SelectedIndexChanged
+            If CType(sender, ComboBox).SelectedIndex < 0 Then Exit Sub
             Dim intTo As Integer = If(sender Is cbo店舗To, 1, 0)
             Dim txt As TextBox = If(intTo = 1, txt店舗To, txt店舗From)
             txt.Text = Split(CStr(CType(sender, ComboBox).SelectedItem), " ")(0)
@@ -297,7 +300,7 @@ Namespace Frmプリント範囲
         Private Sub subBox_Enter(ByVal sender As Object, ByVal e As EventArgs)
             Dim intTo As Integer
             Dim row As ItemRow = fncRow(sender, intTo)
-            mstrEntered = CType(sender, TextBox).Text
+            mstrEntered(sender) = CType(sender, TextBox).Text
             CntFP.mcntFPstrMsg = gudt項目Data(row.intItem).mstrMemo1
             CntFP.cntsubFP_Disp(5)
             RaiseEvent Frmプリント範囲_TxtIn(row.intItem * 2 - 1 + intTo)
@@ -307,8 +310,8 @@ Namespace Frmプリント範囲
         Private Sub subBox_Validated(ByVal sender As Object, ByVal e As EventArgs)
             Dim intTo As Integer
             Dim row As ItemRow = fncRow(sender, intTo)
-            If CType(sender, TextBox).Text = mstrEntered Then Exit Sub
-            mstrEntered = CType(sender, TextBox).Text
+            If Not mstrEntered.ContainsKey(sender) OrElse CType(sender, TextBox).Text = mstrEntered(sender) Then Exit Sub
+            mstrEntered(sender) = CType(sender, TextBox).Text
             subName_Set(row, intTo)
             RaiseEvent Frmプリント範囲_Txtchg(row.intItem * 2 - 1 + intTo)
         End Sub

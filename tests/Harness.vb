@@ -95,7 +95,7 @@ Public Module Harness
     End Sub
 
     ''' <summary>Raises a key on a form as the keyboard does: its KeyDown handlers run.</summary>
-    Public Sub Press(ByVal frm As Form, ByVal keyData As Keys)
+    Public Sub Press(ByVal frm As Control, ByVal keyData As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {New KeyEventArgs(keyData)})
     End Sub
 
@@ -120,5 +120,22 @@ Public Module Child
             Return output.Result
         End Using
     End Function
+
+End Module
+
+Public Module Screens
+
+    ''' <summary>Types a value into a box and confirms it with Enter, as a user does.</summary>
+    Public Sub Enter(ByVal txt As TextBox, ByVal strValue As String)
+        txt.FindForm().ActiveControl = txt
+        txt.Text = strValue
+        Press(txt, Keys.Enter)
+    End Sub
+
+    ''' <summary>Answers the password (or staff number) dialog.</summary>
+    Public Sub AnswerNumber(ByVal frm As FrmPassWord.FrmPassWord, ByVal strValue As String)
+        frm.Controls.OfType(Of TextBox).First().Text = strValue
+        frm.DialogResult = DialogResult.OK
+    End Sub
 
 End Module
