@@ -25,7 +25,7 @@ psql -h 127.0.0.1 -U postgres -d mt0810a -q -v ON_ERROR_STOP=1 -f src/MT0810A.sq
 cd tests/bin/Debug/net48
 rc=0
 rm -f results.xml
-MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe MT0810A.Tests.exe \
+MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" mono xunit.console.exe MT0810A.Tests.exe \
   -noappdomain -parallel none -xml results.xml || rc=$?
 [ -f results.xml ] || exit $rc
 total=$(grep -o 'total="[0-9]*"' results.xml | head -1 | tr -dc 0-9)

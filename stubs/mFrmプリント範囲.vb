@@ -193,7 +193,7 @@ Namespace Frmプリント範囲
         Public Shadows Function ShowDialog() As DialogResult
             Dim typThread As Type = GetType(Application).GetNestedType("MWFThread", Reflection.BindingFlags.NonPublic)
             ShowDialog = MyBase.ShowDialog()
-            If typThread IsNot Nothing AndAlso Application.OpenForms.Count = 0 Then
+            If typThread IsNot Nothing Then
                 Dim objThread As Object = typThread.GetProperty("Current").GetValue(Nothing, Nothing)
                 Dim ctx As ApplicationContext = CType(typThread.GetProperty("Context").GetValue(objThread, Nothing), ApplicationContext)
                 If ctx IsNot Nothing AndAlso ctx.MainForm IsNot Nothing AndAlso ctx.MainForm.IsDisposed Then

@@ -89,6 +89,7 @@ Public Module Harness
         mcnnMate = New NpgsqlConnection
         gdtbMain = New DataTable
         Messages.Clear()
+        Console.WriteLine("RUN " & New Diagnostics.StackTrace().GetFrame(1).GetMethod().Name)
         script.Start()
         mFrmMT0810A.Main()
         script.Finish()

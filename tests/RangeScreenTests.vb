@@ -15,7 +15,7 @@ Public Class RangeScreenTests
     Public Sub Layout_PlacesTheItemsInUseWithTheirDefaults()
         Dim strMonth As String = Format(Now, "yyyy/MM")
         Dim strDate As String = Format(If(mintDay = 99, Date.DaysInMonth(Now.Year, Now.Month), mintDay), "00")
-        RunProgram(New Script().On(Of Range)(
+        RunProgram(New Script().OnRange(
             Sub(f)
                 Assert.Equal({"店舗コード*: ", "基準年月*:   ", "締め日付*:   ", "対象締日 :   ", "仕入先*:     "},
                              {f.lbl店舗.Text, f.Controls.OfType(Of Label).First(Function(l) l.Text.StartsWith("基準")).Text, f.lbl日付.Text, f.lblレポート.Text, f.lbl仕入先.Text})
@@ -38,7 +38,7 @@ Public Class RangeScreenTests
     Public Sub ClosingDayAndBaseMonth_SetTheClosingDate()
         Dim strAfter30 As String = "", blnFocus As Boolean
         Dim strDay As String = If(mintDay = 14, "15", "14")
-        RunProgram(New Script().On(Of Range)(
+        RunProgram(New Script().OnRange(
             Sub(f)
                 Enter(f.txt年月From, "2024/02")
                 Assert.Equal("2024/02/" & If(mintDay = 99, "29", Format(mintDay, "00")), f.txt日付To.Text)
@@ -51,7 +51,7 @@ Public Class RangeScreenTests
                 Enter(f.txt年月From, "2023/02")
                 Assert.Equal("2023/02/28", f.txt日付To.Text)
                 Enter(f.txtレポートFrom, "30")
-            End Sub).Answer().On(Of Range)(
+            End Sub).Answer().OnRange(
             Sub(f)
                 strAfter30 = f.txt日付To.Text
                 blnFocus = f.ActiveControl Is f.txtレポートFrom
@@ -64,7 +64,7 @@ Public Class RangeScreenTests
 
     <Fact>
     Public Sub SupplierCheck_EnablesTheSupplierRangeAndClearsItBack()
-        RunProgram(New Script().On(Of Range)(
+        RunProgram(New Script().OnRange(
             Sub(f)
                 f.chk1_1.Checked = True
                 Assert.True(f.txt仕入先From.Enabled And f.txt仕入先To.Enabled)
@@ -82,7 +82,7 @@ Public Class RangeScreenTests
         Dim seen As New List(Of String)
         For intMode As Integer = 0 To 2
             ResetDb(intMode)
-            RunProgram(New Script().On(Of Range)(
+            RunProgram(New Script().OnRange(
                 Sub(f)
                     seen.Add(String.Join(" ", f.txt店舗From.Text, f.txt店舗To.Text, f.txt店舗From.Enabled, f.cbo店舗From.Visible))
                     If f.cbo店舗To.Visible Then
@@ -99,7 +99,7 @@ Public Class RangeScreenTests
     Public Sub Keys_F3ResetsShiftF1AsksTheStaffAndRefusedKeysDoNothing()
         Dim outs As New List(Of Integer)
         Dim strStaff As String = "", lngStaff As Long
-        RunProgram(New Script().On(Of Range)(
+        RunProgram(New Script().OnRange(
             Sub(f)
                 AddHandler f.Frmプリント範囲_Out, Sub(e) outs.Add(e)
                 Enter(f.txt店舗From, "2")
@@ -111,7 +111,7 @@ Public Class RangeScreenTests
                 Press(f, Keys.F5 Or Keys.Shift)
                 f.mblnChk_Cancel = False
                 Press(f, Keys.F1 Or Keys.Shift)
-            End Sub).On(Of FrmPassWord.FrmPassWord)(Sub(p) AnswerNumber(p, "42")).On(Of Range)(
+            End Sub).On(Of FrmPassWord.FrmPassWord)(Sub(p) AnswerNumber(p, "42")).OnRange(
             Sub(f)
                 strStaff = f.CntHP.mcntHP_NAME(8)
                 lngStaff = f.glngIni担当者
@@ -125,16 +125,16 @@ Public Class RangeScreenTests
     <Fact>
     Public Sub ShiftF5_OpensTheSettingsScreenBehindTheSupervisorPassword()
         Dim strTitle As String = ""
-        RunProgram(New Script().On(Of Range)(Sub(f) Press(f, Keys.F5 Or Keys.Shift)) _
+        RunProgram(New Script().OnRange(Sub(f) Press(f, Keys.F5 Or Keys.Shift)) _
             .On(Of FrmPassWord.FrmPassWord)(Sub(p) AnswerNumber(p, "999")).Answer() _
-            .On(Of Range)(Sub(f) Press(f, Keys.F5 Or Keys.Shift)) _
+            .OnRange(Sub(f) Press(f, Keys.F5 Or Keys.Shift)) _
             .On(Of FrmPassWord.FrmPassWord)(Sub(p) AnswerNumber(p, "1234")) _
             .On(Of FrmMT0810A_設定)(
                 Sub(s)
                     strTitle = s.Controls.OfType(Of cntHaedPanel.cntHeadPanel).First().mcntHP_NAME(0)
                     Press(s, Keys.F1)
                 End Sub) _
-            .Wait(Function() Script.Shown(Of FrmMT0810A_設定)() Is Nothing, Sub() Press(Script.Shown(Of Range)(), Keys.F1)))
+            .OnRange(Sub(f) Press(f, Keys.F1)))
         Assert.Equal({"パスワードが違います。処理を終了します。"}, Messages)
         Assert.Equal("買掛繰越(締日処理) 設定", strTitle)
     End Sub

@@ -9,6 +9,7 @@ Public Class Script
     Private ReadOnly mSteps As New List(Of KeyValuePair(Of Func(Of Boolean), Action))
     Private mintNext As Integer
     Private mintStarted As Integer
+    Private mintDone As Integer
     Private mblnAnswerAlways As Boolean
     Private WithEvents mTimer As New Timer With {.Interval = 30}
     Private ReadOnly mWatch As New Diagnostics.Stopwatch
@@ -23,6 +24,15 @@ Public Class Script
     ''' <summary>Acts on the screen of type T once it is shown.</summary>
     Public Function [On](Of T As Form)(ByVal act As Action(Of T)) As Script
         Return Wait(Function() Shown(Of T)() IsNot Nothing, Sub() act(Shown(Of T)()))
+    End Function
+
+    ''' <summary>Acts on the range screen once every step before has ended and no other screen is shown.</summary>
+    Public Function OnRange(ByVal act As Action(Of Frmプリント範囲.mFrmプリント範囲)) As Script
+        Dim intIndex As Integer = mSteps.Count
+        Return Wait(Function() mintDone = intIndex AndAlso Shown(Of Frmプリント範囲.mFrmプリント範囲)() IsNot Nothing _
+                        AndAlso Application.OpenForms.Cast(Of Form).All(Function(f) Not f.Visible OrElse TypeOf f Is mFrmMT0810A OrElse TypeOf f Is Frmプリント範囲.mFrmプリント範囲) _
+                        AndAlso Not Shown(Of Frmプリント範囲.mFrmプリント範囲)().mblnChk_Cancel,
+                    Sub() act(Shown(Of Frmプリント範囲.mFrmプリント範囲)()))
     End Function
 
     ''' <summary>Answers the next message box with the button of that result.</summary>
@@ -64,6 +74,7 @@ Public Class Script
         Try
             mintStarted = intStep + 1
             mSteps(intStep).Value.Invoke()
+            mintDone += 1
         Catch ex As Exception
             ' A failing step cannot unwind the program's screens: the run stops here, loudly.
             Console.Error.WriteLine("SCRIPT FAILED: " & ex.ToString())
@@ -77,7 +88,7 @@ Public Class Script
                 If MsgBoxForm() IsNot Nothing Then AnswerBox(DialogResult.OK)
                 Exit Sub
             End If
-            If mWatch.Elapsed.TotalSeconds > 60 Then Throw New TimeoutException("step " & (mintNext + 1) & " did not come")
+            If mWatch.Elapsed.TotalSeconds > 60 Then Throw New TimeoutException("step " & (mintNext + 1) & " did not come; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(f) f.Name & If(f.Visible, "", "(hidden)"))))
             If mintStarted = mintNext AndAlso mintNext < mSteps.Count AndAlso mSteps(mintNext).Key.Invoke() Then
                 Dim intStep As Integer = mintNext
                 mintNext += 1

@@ -11,7 +11,7 @@ Public Class StartTests
     <Fact>
     Public Sub Start_OpensTheRangeScreenWithTitleHeaderAndKeys()
         Dim strText As String = "", strHead() As String = Nothing, blnKey() As Boolean = Nothing, strKey() As String = Nothing
-        RunProgram(New Script().On(Of Frmプリント範囲.mFrmプリント範囲)(
+        RunProgram(New Script().OnRange(
             Sub(f)
                 strText = f.Text
                 strHead = CType(f.CntHP.mcntHP_NAME.Clone(), String())
@@ -30,12 +30,12 @@ Public Class StartTests
     Public Sub ScreenDefinition_IsWrittenWhenMissingAndReadWhenPresent()
         Dim strLabel As String = ""
         File.Delete(mstrDefinition)
-        RunProgram(New Script().On(Of Frmプリント範囲.mFrmプリント範囲)(Sub(f) Press(f, Keys.F1)))
+        RunProgram(New Script().OnRange(Sub(f) Press(f, Keys.F1)))
         Dim strXml As String = File.ReadAllText(mstrDefinition, Text.Encoding.GetEncoding("Shift_JIS"))
         Assert.Contains("店舗コード*:", strXml)
 
         File.WriteAllText(mstrDefinition, strXml.Replace("店舗コード*:", "店コード*:"), Text.Encoding.GetEncoding("Shift_JIS"))
-        RunProgram(New Script().On(Of Frmプリント範囲.mFrmプリント範囲)(
+        RunProgram(New Script().OnRange(
             Sub(f)
                 strLabel = f.lbl店舗.Text
                 Press(f, Keys.F1)
@@ -66,7 +66,7 @@ Public Class StartTests
     <Fact>
     Public Sub F1_EndsAndWritesTheSettingsBackAndClosesTheConnection()
         Dim ini As clsCommDB.clsCommDB = Nothing
-        RunProgram(New Script().On(Of Frmプリント範囲.mFrmプリント範囲)(
+        RunProgram(New Script().OnRange(
             Sub(f)
                 ini = gobjCommDB
                 gintIni担当Level = 5
