@@ -140,3 +140,42 @@ Public Module Screens
     End Sub
 
 End Module
+
+''' <summary>Test data: suppliers, slips and carry-forward rows of company 1.</summary>
+Public Module Data
+
+    ''' <summary>A supplier with closing days and sites (pairs: day, site) and its tax kind and rounding.</summary>
+    Public Sub Supplier(ByVal intCD As Integer, ByVal strName As String, ByVal intTaxKubn As Integer, ByVal intTaxComp As Integer, ByVal ParamArray intDaySite() As Integer)
+        Dim strCols As String = "", strVals As String = ""
+        For i As Integer = 0 To intDaySite.Length \ 2 - 1
+            strCols &= ", SIME" & (i + 1) & ", SITE" & (i + 1)
+            strVals &= ", " & intDaySite(2 * i) & ", " & intDaySite(2 * i + 1)
+        Next
+        Sql("INSERT INTO SIIRE (KAISYA, CD, NAME, TAXKUBN, TAXCOMP" & strCols & ") VALUES (1, " & intCD & ", '" & strName & "', " & intTaxKubn & ", " & intTaxComp & strVals & ")")
+    End Sub
+
+    ''' <summary>A slip: KUBN 1 purchase, 2 return, 3 payment.</summary>
+    Public Sub Slip(ByVal intStore As Integer, ByVal intKubn As Integer, ByVal intSiire As Integer, ByVal intDate As Integer, ByVal decKin As Decimal, Optional ByVal decTax As Decimal = 0)
+        Sql(String.Format("INSERT INTO SITZT (KAISYA, S_DATE, TENPO, KUBN, SIIRE, DDATE, KIN, TAX) VALUES (1, {3}, {0}, {1}, {2}, {3}, {4}, {5})", intStore, intKubn, intSiire, intDate, decKin, decTax))
+    End Sub
+
+    ''' <summary>A balance carried forward (KUBN 0) at a closing date.</summary>
+    Public Sub Carried(ByVal intStore As Integer, ByVal intSiire As Integer, ByVal intDate As Integer, ByVal decZan As Decimal)
+        Sql(String.Format("INSERT INTO SITZT (KAISYA, S_DATE, TENPO, KUBN, SIIRE, DDATE, ZAN) VALUES (1, {2}, {0}, 0, {1}, {2}, {3})", intStore, intSiire, intDate, decZan))
+    End Sub
+
+    ''' <summary>The review screen's grid, a line a row: supplier, name, then the amounts.</summary>
+    Public Function Grid(ByVal frm As Frm買掛繰越) As String()
+        Dim dgv As DataGridView = frm.Controls.OfType(Of DataGridView).First()
+        Return dgv.Rows.Cast(Of DataGridViewRow).Select(
+            Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell).Where(Function(c) c.Visible).Select(Function(c) Convert.ToString(c.FormattedValue)))).ToArray()
+    End Function
+
+    ''' <summary>Sets the base month and closing day on the range screen and presses F12 抽出.</summary>
+    Public Sub Extract(ByVal f As Frmプリント範囲.mFrmプリント範囲, ByVal strMonth As String, ByVal strDay As String)
+        Enter(f.txt年月From, strMonth)
+        Enter(f.txtレポートFrom, strDay)
+        Press(f, Keys.F12)
+    End Sub
+
+End Module
