@@ -4,14 +4,7 @@
 # runner under mono inside xvfb-run. Run as root on Debian.
 set -euo pipefail
 cd "$(dirname "$0")"
-need=()
-command -v mono >/dev/null || need+=(mono-complete)
-command -v xvfb-run >/dev/null || need+=(xvfb xauth)
-ls /usr/lib/postgresql/*/bin/initdb >/dev/null 2>&1 || need+=(postgresql)
-if [ ${#need[@]} -gt 0 ]; then
-  apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
-fi
+bash install.sh
 dotnet build tests/MT0810A.Tests.vbproj -nologo -v q
 pgbin=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
 export PGPORT=${PGPORT:-54329}

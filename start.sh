@@ -4,14 +4,7 @@
 # under mono (inside xvfb-run where there is no DISPLAY). Run as root on Debian.
 set -euo pipefail
 cd "$(dirname "$0")"
-need=()
-command -v mono >/dev/null || need+=(mono-complete)
-command -v xvfb-run >/dev/null || need+=(xvfb xauth)
-ls /usr/lib/postgresql/*/bin/initdb >/dev/null 2>&1 || need+=(postgresql)
-if [ ${#need[@]} -gt 0 ]; then
-  apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
-fi
+bash install.sh
 dotnet build src/MT0810A.vbproj -nologo -v q
 pg_ctlcluster "$(ls /etc/postgresql | sort -V | tail -1)" main start 2>/dev/null || true
 if ! su postgres -c "psql -tAc \"SELECT 1 FROM pg_database WHERE datname = 'mt0810a'\"" | grep -q 1; then

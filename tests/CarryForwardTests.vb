@@ -1,12 +1,10 @@
 ''' <summary>Issue 5: the carry-forward run from the review screen, its cancel, and the log.</summary>
 Public Class CarryForwardTests
+    Inherits ProgramTest
 
     Private ReadOnly mstrLog As String = AppPath & "/LOG/MT0810A.log"
 
     Public Sub New()
-        WriteSettings()
-        ResetDb()
-        File.Delete(AppPath & "/INI/MT0810A_買掛繰越.xml")
         File.Delete(mstrLog)
         Supplier(100, "山田商事", 0, 0, 15, 115)
         Supplier(200, "鈴木物産", 1, 0, 15, 115)

@@ -2,12 +2,7 @@ Imports Range = Frmプリント範囲.mFrmプリント範囲
 
 ''' <summary>Issue 4: F12 抽出, the target suppliers, their balances and the review screen.</summary>
 Public Class ExtractTests
-
-    Public Sub New()
-        WriteSettings()
-        ResetDb()
-        File.Delete(AppPath & "/INI/MT0810A_買掛繰越.xml")
-    End Sub
+    Inherits ProgramTest
 
     <Fact>
     Public Sub F12_ShowsEachTargetSuppliersBalanceOnTheReviewScreen_AndF1GoesBackWritingNothing()

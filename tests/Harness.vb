@@ -179,3 +179,12 @@ Public Module Data
     End Sub
 
 End Module
+
+''' <summary>Each test starts from the settings, the masters and the default screen definition.</summary>
+Public MustInherit Class ProgramTest
+    Protected Sub New()
+        WriteSettings()
+        ResetDb()
+        File.Delete(AppPath & "/INI/MT0810A_買掛繰越.xml")
+    End Sub
+End Class

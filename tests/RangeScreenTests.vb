@@ -2,14 +2,9 @@ Imports Range = Frmプリント範囲.mFrmプリント範囲
 
 ''' <summary>Issue 3: the range entry screen as mFrmMT0810A configures it and handles its events.</summary>
 Public Class RangeScreenTests
+    Inherits ProgramTest
 
     Private ReadOnly mintDay As Integer = If(Now.Day > 28, 99, Now.Day)
-
-    Public Sub New()
-        WriteSettings()
-        ResetDb()
-        File.Delete(AppPath & "/INI/MT0810A_買掛繰越.xml")
-    End Sub
 
     <Fact>
     Public Sub Layout_PlacesTheItemsInUseWithTheirDefaults()

@@ -70,15 +70,19 @@ Public Class Script
         Assert.True(mintNext = mSteps.Count, "the program ended before step " & (mintNext + 1) & " of " & mSteps.Count)
     End Sub
 
+    ''' <summary>A failing step cannot unwind the program's screens: the run stops here, loudly.</summary>
+    Private Shared Sub Fail(ByVal ex As Exception)
+        Console.Error.WriteLine("SCRIPT FAILED: " & ex.ToString())
+        Environment.Exit(97)
+    End Sub
+
     Private Sub RunStep(ByVal intStep As Integer)
         Try
             mintStarted = intStep + 1
             mSteps(intStep).Value.Invoke()
             mintDone += 1
         Catch ex As Exception
-            ' A failing step cannot unwind the program's screens: the run stops here, loudly.
-            Console.Error.WriteLine("SCRIPT FAILED: " & ex.ToString())
-            Environment.Exit(97)
+            Fail(ex)
         End Try
     End Sub
 
@@ -95,9 +99,7 @@ Public Class Script
                 mInvoker.BeginInvoke(New Action(Sub() RunStep(intStep)))
             End If
         Catch ex As Exception
-            ' A failing step cannot unwind the program's screens: the run stops here, loudly.
-            Console.Error.WriteLine("SCRIPT FAILED: " & ex.ToString())
-            Environment.Exit(97)
+            Fail(ex)
         End Try
     End Sub
 

@@ -1,12 +1,8 @@
 ''' <summary>Issue 2: start, screen definition, a start that cannot go on, and F1 終了.</summary>
 Public Class StartTests
+    Inherits ProgramTest
 
     Private ReadOnly mstrDefinition As String = AppPath & "/INI/MT0810A_買掛繰越.xml"
-
-    Public Sub New()
-        WriteSettings()
-        ResetDb()
-    End Sub
 
     <Fact>
     Public Sub Start_OpensTheRangeScreenWithTitleHeaderAndKeys()
