@@ -59,7 +59,7 @@ Namespace cntFkeyPanel
                     For intI = 1 To 24
                         With mbtnKey(intI)
                             .SetBounds(((intI - 1) Mod 12) * intW, 24 + ((intI - 1) \ 12) * 36, intW - 2, 35)
-                            .Text = mcntFPstrL_NAME(intI) & vbCrLf & mcntFPstrB_NAME(intI)
+                            .Text = mcntFPstrL_NAME(intI) & " " & mcntFPstrB_NAME(intI)
                             .BackColor = mcntFPcolBColor(intI)
                             .ForeColor = mcntFPcolFColor(intI)
                             .Visible = mcntFPstrB_NAME(intI) <> ""
