@@ -51,6 +51,18 @@ Public Class CarryForwardTests
     End Sub
 
     <Fact>
+    Public Sub Schedule_TakesTheBalanceAlreadyDueOnItsPaymentDate()
+        Supplier(300, "佐藤商店", 1, 0, 10, 115, 20, 115)
+        Slip(1, 1, 300, 20261105, 2000)
+        Slip(1, 1, 300, 20261115, 3000)
+        RunProgram(New Script().OnRange(Sub(f) Extract(f, "2026/11", "10")).On(Of Frm買掛繰越)(Sub(r) Press(r, Keys.F12)).Answer() _
+            .OnRange(Sub(f) Extract(f, "2026/11", "20")).On(Of Frm買掛繰越)(Sub(r) Press(r, Keys.F12)).Answer() _
+            .OnRange(Sub(f) Press(f, Keys.F1)))
+        Assert.Equal({"20261110 20261215 0 2000", "20261120 20261215 2000 5000"},
+                     Query("SELECT SDATE, HDATE, ZENHARAI, ZAN FROM HARAI WHERE SIIRE = 300 ORDER BY SDATE").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CDec(v).ToString("0")))))
+    End Sub
+
+    <Fact>
     Public Sub Cancel_AsksFirst_ThenDeletesWhatTheRunWroteAndLeavesTheSlips()
         Dim afterNo() As String = Nothing, afterYes() As String = Nothing, boxes As String = "", back() As String = Nothing
         RunProgram(New Script().OnRange(
