@@ -1413,10 +1413,10 @@ Fnc_Exit:
         For intI = 0 To gdtbMain.Rows.Count - 1
             dr = gdtbMain.Rows(intI)
             intSiire = CInt(dr("SIIRECD"))
-            For intJ = 1 To gSiire_Max
-                If intSiire = gSiire_Item(intI).intSiire Then
-                    If gSiire_Item(intI).intTaxKubn = 0 Then  ' 請求単位消費税の処理 ' ０：請求単位　１：納品単位
-                        Sub請求単位消費税(gSiire_Item(intI).intSiire, gSiire_Item(intI).intTaxComp)
+            For intJ = 0 To gSiire_Max - 1
+                If intSiire = gSiire_Item(intJ).intSiire Then
+                    If gSiire_Item(intJ).intTaxKubn = 0 Then  ' 請求単位消費税の処理 ' ０：請求単位　１：納品単位
+                        Sub請求単位消費税(gSiire_Item(intJ).intSiire, gSiire_Item(intJ).intTaxComp)
                         Exit For
                     End If
                 End If
@@ -1797,7 +1797,7 @@ Fnc_Exit:
                     If Fnc実行条件チェック() = True Then
                         sub問合せ実行処理()
                         ' mdecRec_Cnt is set to 1 only when slip data was read. It is 0 after
-                        ' subErr_Syori, and only a positive value opens the review screen.
+                        ' subErr_Syori or a failed query, and only a positive value opens the review screen.
                         If (mdecRec_Cnt > CDec(0)) Then
                             gFrm買掛繰越.dgv1.DataSource = gdtbMain
                             gFrm買掛繰越.ShowDialog()
@@ -2029,9 +2029,9 @@ Fnc_Exit:
         intKariDate = intSite Mod 100
 
         dtm = CDate(gFrmプリント範囲.txt日付From.Text)
-        ' C_レポートF is used here only as the number 29. Days 30 and above become 99, meaning month
+        ' C_レジF is used here only as the number 29. Days 30 and above become 99, meaning month
         ' end; days 1–29 are kept.
-        If intKariDate > C_レポートF Then intKariDate = 99
+        If intKariDate > C_レジF Then intKariDate = 99
 
         ' Site 0 means payment on the closing date itself.
         If intSite = 0 Then
@@ -2154,9 +2154,10 @@ Fnc_Exit:
                                 & " ,担当者 : " & Format(CInt(gFrmプリント範囲.CntHP.mcntHP_NAME(C_8)), "############0") _
                             )
                             ' The log line is written before Commit, and Commit happens only when
-                            ' every supplier's delete succeeded.
+                            ' every supplier's delete succeeded; otherwise the deletes are rolled back.
                             gobjSITZ.mtrnOracle.Commit()
-
+                        Else
+                            gobjSITZ.mtrnOracle.Rollback()
                         End If
                     Else
                         gobjCommDB.psbログ出力(gstrPGMID & ", 買掛繰越取消処理 対象ありませんでした。")
@@ -2234,7 +2235,7 @@ Fnc_Exit:
             .CntFP.cntsubFP_Disp(6)
             gintMyGyo = 0
 
-            ' The first supplier that fails stops the loop, and Commit is then skipped.
+            ' The first supplier that fails stops the loop, and the run is then rolled back.
             For intI = 0 To gSiire_Max - 1
                 .CntFP.mcntFPintPbar(C_1) = intI + 1
                 .CntFP.cntsubFP_Disp(6)
@@ -2269,6 +2270,8 @@ Fnc_Exit:
             If blnRet = True Then
                 ' Commit happens only when every supplier succeeded.
                 gobjSITZ.mtrnOracle.Commit()
+            Else
+                gobjSITZ.mtrnOracle.Rollback()
             End If
 
             .CntFP.mcntFPstrMsg = ""
@@ -2626,11 +2629,14 @@ Fnc_Exit:
                             Call Sub請求単位消費税()
 
                         Else
-                            ' If the carry-over or slip queries fail, the review table is emptied.
+                            ' If the carry-over or slip queries fail, the review table is emptied
+                            ' and the count is 0, so the review screen does not open.
                             gdtbMain.Clear() ' ＥＲＲ
+                            mdecRec_Cnt = CDec(0)
                         End If
                     Else
                         gdtbMain.Clear() ' ＥＲＲ
+                        mdecRec_Cnt = CDec(0)
                     End If
                 Else
                     Call subErr_Syori()
@@ -2695,8 +2701,8 @@ Fnc_Exit:
         With g_Frm買掛売掛明細
 
             .gobjCommDB = gobjCommDB
-            ' All suppliers are inserted under one transaction. The first failure stops the loop,
-            ' and Commit is skipped.
+            ' All suppliers are inserted under one transaction. The first failure stops the loop
+            ' and rolls the transaction back.
             .mtrnOracle = mcnnMate.BeginTransaction
             .gintIni会社 = gintIni会社
 
@@ -2705,6 +2711,7 @@ Fnc_Exit:
                 If .FncKAURKAN_KaInsert(gintIni店舗, gintIni端末, gSiire_Item(intI).intSiire, gintTenpo_S, gintTenpo_E, gSiire_Item(intI).intSime_DateS, gSiire_Item(intI).intSime_DateE) = True Then
                 Else
                     blnRet = False
+                    .mtrnOracle.Rollback()
                     GoTo Fnc_Exit
 
                 End If

@@ -63,6 +63,31 @@ Public Class CarryForwardTests
     End Sub
 
     <Fact>
+    Public Sub RunAndCancel_ThatFail_ChangeNothingAndLeaveTheNextStepWorking()
+        Dim failed() As String = Nothing, back() As String = Nothing
+        ' The database refuses to delete payment schedules.
+        Sql("CREATE RULE REFUSE AS ON DELETE TO HARAI DO INSTEAD SELECT 1 / 0")
+        Try
+            RunProgram(New Script().OnRange(Sub(f) Extract(f, "2026/11", "15")).On(Of Frm買掛繰越)(Sub(r) Press(r, Keys.F12)).Answer() _
+                .OnRange(
+                    Sub(f)
+                        failed = Written()
+                        Press(f, Keys.F9 Or Keys.Shift)
+                    End Sub).Answer(DialogResult.Yes) _
+                .OnRange(Sub(f) Press(f, Keys.F12)).On(Of Frm買掛繰越)(
+                    Sub(r)
+                        back = Grid(r)
+                        Press(r, Keys.F1)
+                    End Sub).OnRange(Sub(f) Press(f, Keys.F1)))
+        Finally
+            Sql("DROP RULE REFUSE ON HARAI")
+        End Try
+        Assert.Empty(failed)
+        Assert.Equal({"100 山田商事 100,000 75,000 0 80,000 7,500 102,500", "200 鈴木物産 0 1,000 100 5,000 0 -3,900"}, back)
+        Assert.Equal({"買掛繰越は失敗しました。", "上記条件以降の「買掛繰越」を取消していいですか。？？？"}, Messages)
+    End Sub
+
+    <Fact>
     Public Sub Cancel_AsksFirst_ThenDeletesWhatTheRunWroteAndLeavesTheSlips()
         Dim afterNo() As String = Nothing, afterYes() As String = Nothing, boxes As String = "", back() As String = Nothing
         RunProgram(New Script().OnRange(

@@ -55,12 +55,29 @@ Public Class ExtractTests
     End Sub
 
     <Fact>
+    Public Sub F12_WhenTheWorkRowsOrTheQueryFail_SaysThereIsNoDataAndOpensNoReview()
+        Supplier(100, "山田商事", 1, 0, 15, 115)
+        Supplier(200, "鈴木物産", 1, 0, 20, 115)
+        ' The database refuses the work row of supplier 200, and the payables query cannot read SITZT.
+        Sql("ALTER TABLE KAURKAN ADD CONSTRAINT REFUSE CHECK (SIIRE <> 200)", "ALTER TABLE SITZT RENAME KIN TO KIN_")
+        Try
+            RunProgram(New Script().OnRange(Sub(f) Extract(f, "2026/11", "20")).Answer().Answer() _
+                .OnRange(Sub(f) Extract(f, "2026/11", "15")).Answer().OnRange(Sub(f) Press(f, Keys.F1)))
+        Finally
+            Sql("ALTER TABLE KAURKAN DROP CONSTRAINT REFUSE", "ALTER TABLE SITZT RENAME KIN_ TO KIN")
+        End Try
+        Assert.Equal({"エラーが発生しましたので、処理を中止してください。", "印刷対象データはありませんでした。デ－タチェックを行ってください。",
+                      "印刷対象データはありませんでした。デ－タチェックを行ってください。"}, Messages)
+    End Sub
+
+    <Fact>
     Public Sub Targets_AreTheSuppliersClosingThatDay_WithTheirPaymentDates()
         Supplier(100, "A", 1, 0, 15, 202)
         Supplier(200, "B", 1, 0, 10, 100, 15, 131)
         Supplier(300, "C", 1, 0, 15, 0)
         Supplier(400, "D", 1, 0, 10, 115)
         Supplier(500, "E", 1, 0, 99, 199)
+        Supplier(600, "F", 1, 0, 15, 129)
         Dim dates As New List(Of String)
         RunProgram(New Script().OnRange(Sub(f) Extract(f, "2026/12", "15")).On(Of Frm買掛繰越)(
             Sub(r)
@@ -71,7 +88,7 @@ Public Class ExtractTests
                 dates.AddRange(gSiire_Item.Take(gSiire_Max).Select(Function(s) s.intSiire & ":" & s.intHaraiDate))
                 Press(r, Keys.F1)
             End Sub).OnRange(Sub(f) Press(f, Keys.F1)))
-        Assert.Equal({"100:20270202", "200:20270131", "300:20261215", "500:20270228"}, dates)
+        Assert.Equal({"100:20270202", "200:20270131", "300:20261215", "600:20270129", "500:20270228"}, dates)
     End Sub
 
     <Fact>
