@@ -56,16 +56,16 @@ Public Class FrmMT0810A_設定
             Fkey(loopCnt) = CntFP.mcntFPintF_FUNC(loopCnt)
         Next
         'Fkeyの表示
-        CntFP.cntsubFP_Disp(F終了)
+        CntFP.cntsubFP_Disp(1)
         ' The check runs from Shown, after the header and keys are drawn, so the screen is already
         ' visible behind the password dialog.
         Call sub処理開始()
     End Sub
 
     Private Sub FrmMT0810A_設定_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        ' KeyCode 112 to 123 are F1 to F12, so subtracting 111 turns them into 1 to 12, the same
-        ' numbers as the F終了, F中止 and F実行 constants.
-        If 112 <= e.KeyCode And e.KeyCode <= 123 Then
+        ' Subtracting 111 turns F1 to F12 (KeyCode 112 to 123) into 1 to 12, the same numbers as the
+        ' F終了, F中止 and F実行 constants.
+        If Keys.F1 <= e.KeyCode And e.KeyCode <= Keys.F12 Then
             CntFP.cntFkey_Down_Chk(e.KeyCode - 111)
         End If
     End Sub

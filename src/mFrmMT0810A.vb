@@ -91,8 +91,7 @@ Partial Public Class mFrmMT0810A
     Private Const C_締日 As Integer = 16
 
     ''' <summary>
-    ''' F and T are From and To field positions 1–30. Elsewhere they are also used as plain numbers,
-    ''' such as 18, 20, 28 and 29.
+    ''' F and T are From and To field positions 1–30.
     ''' </summary>
     Private Const C_店舗F As Integer = 1
     Private Const C_年月F As Integer = 3
@@ -139,7 +138,7 @@ Partial Public Class mFrmMT0810A
     Private Const C_ヘッダー4 As Integer = 4
 
     ''' <summary>
-    ''' Used as command-line field positions 0 and 1.
+    ''' The payables query's gintBaraType values.
     ''' </summary>
     Private Const C_基本 As Integer = 0
     Private Const C_バラ As Integer = 1
@@ -397,12 +396,12 @@ Partial Public Class mFrmMT0810A
             .CntFP.mcntFPcolFColor(C_F終了) = Color.Black
 
 
-            .CntFP.mcntFPintF_FUNC(12) = True
+            .CntFP.mcntFPintF_FUNC(C_F実行) = True
 
-            .CntFP.mcntFPstrL_NAME(12) = "F12"
-            .CntFP.mcntFPstrB_NAME(12) = "実行"
-            .CntFP.mcntFPcolBColor(12) = Color.White
-            .CntFP.mcntFPcolFColor(12) = Color.Black
+            .CntFP.mcntFPstrL_NAME(C_F実行) = "F12"
+            .CntFP.mcntFPstrB_NAME(C_F実行) = "実行"
+            .CntFP.mcntFPcolBColor(C_F実行) = Color.White
+            .CntFP.mcntFPcolFColor(C_F実行) = Color.Black
             .CntFP.cntsubFP_Disp(1)
 
             AddHandler g_Frm買掛繰越.Frm買掛繰越_Out, AddressOf Frm買掛繰越_out
@@ -543,8 +542,8 @@ Partial Public Class mFrmMT0810A
             .CntFP.mcntFPcolBColor(C_F取消) = gcolBＰＤＦ
             .CntFP.mcntFPcolFColor(C_F取消) = gcolFＰＤＦ
 
-            ' Copies the enabled flags for keys 1–24, with C_クラスT used as that number.
-            For intRec = 1 To C_クラスT
+            ' Copies the enabled flags for keys 1–24.
+            For intRec = 1 To 24
                 .Fkey(intRec) = .CntFP.mcntFPintF_FUNC(intRec)
             Next
             .CntFP.cntsubFP_Disp(1)
@@ -569,10 +568,9 @@ Partial Public Class mFrmMT0810A
             .subFkey_Function()
 
 
-            ' C_レポートT is used as the number 28. The default closing day is today's day, or 99
-            ' (month end) from the 29th on. Example: opened on the 30th gives 99; on the 12th
-            ' gives 12.
-            If WDT > C_レポートT Then
+            ' The default closing day is today's day, or 99 (month end) from the 29th on. Example:
+            ' opened on the 30th gives 99; on the 12th gives 12.
+            If WDT > 28 Then
                 WDT = 99
             End If
             gudt項目Data(C_レポート).mlngInitFrom = WDT
@@ -766,16 +764,16 @@ Partial Public Class mFrmMT0810A
         sub各項目定義変換処理(w_str, C_レジ)
 
         w_str = Split(mXml画面定義.Xmlチェック1, ",")
-        subチェックボックス定義変換処理(w_str, 1)
+        subチェックボックス定義変換処理(w_str, C_チェック1)
         w_str = Split(mXml画面定義.Xmlチェック2, ",")
-        subチェックボックス定義変換処理(w_str, 2)
+        subチェックボックス定義変換処理(w_str, C_チェック2)
 
         w_str = Split(mXml画面定義.Xmlラジオ1, ",")
-        subラジオボックス定義変換処理(w_str, 1)
+        subラジオボックス定義変換処理(w_str, C_ラジオ1)
         w_str = Split(mXml画面定義.Xmlラジオ2, ",")
-        subラジオボックス定義変換処理(w_str, 2)
+        subラジオボックス定義変換処理(w_str, C_ラジオ2)
         w_str = Split(mXml画面定義.Xmlラジオ3, ",")
-        subラジオボックス定義変換処理(w_str, 3)
+        subラジオボックス定義変換処理(w_str, C_ラジオ3)
 
         w_str = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
         sub帳票ヘッダー項目定義変換処理(w_str, C_ヘッダー1)
@@ -804,9 +802,9 @@ Partial Public Class mFrmMT0810A
         intJ = LBound(strData)
         For intI = intJ To UBound(strData)
             Select Case intI
-                Case C_基本
+                Case 0
                     gudtCommandData(1).mstrConnand = strData(0)
-                Case C_バラ
+                Case 1
                     gudtCommandData(2).mstrConnand = strData(1)
                 Case 2
                     gudtCommandData(3).mstrConnand = strData(2)
@@ -882,21 +880,19 @@ Partial Public Class mFrmMT0810A
             .mblnchkNm3Flag = CBool(strData(15))
             .mintchkNm3_X = CInt(strData(16))
             .mintchkNm3_Y = CInt(strData(17))
-            ' Several C_ constants are used here only for their numbers, for example C_商品T = 18
-            ' and C_得意先F = 19.
-            .mstrchkNm3 = CStr(strData(C_商品T))
-            .mblnchkNm4Flag = CBool(strData(C_得意先F))
-            .mintchkNm4_X = CInt(strData(C_得意先T))
+            .mstrchkNm3 = CStr(strData(18))
+            .mblnchkNm4Flag = CBool(strData(19))
+            .mintchkNm4_X = CInt(strData(20))
             .mintchkNm4_Y = CInt(strData(21))
-            .mstrchkNm4 = CStr(strData(C_担当者T))
-            .mblnchkNm5Flag = CBool(strData(C_クラスF))
-            .mintchkNm5_X = CInt(strData(C_クラスT))
-            .mintchkNm5_Y = CInt(strData(C_委託F))
-            .mstrchkNm5 = CStr(strData(C_委託T))
-            .mblnchkNm6Flag = CBool(strData(C_レポートF))
-            .mintchkNm6_X = CInt(strData(C_レポートT))
-            .mintchkNm6_Y = CInt(strData(C_レジF))
-            .mstrchkNm6 = CStr(strData(C_レジT))
+            .mstrchkNm4 = CStr(strData(22))
+            .mblnchkNm5Flag = CBool(strData(23))
+            .mintchkNm5_X = CInt(strData(24))
+            .mintchkNm5_Y = CInt(strData(25))
+            .mstrchkNm5 = CStr(strData(26))
+            .mblnchkNm6Flag = CBool(strData(27))
+            .mintchkNm6_X = CInt(strData(28))
+            .mintchkNm6_Y = CInt(strData(29))
+            .mstrchkNm6 = CStr(strData(30))
 
         End With
 
@@ -921,19 +917,19 @@ Partial Public Class mFrmMT0810A
             .mblnchkNm3Flag = CBool(strData(15))
             .mintchkNm3_X = CInt(strData(16))
             .mintchkNm3_Y = CInt(strData(17))
-            .mstrchkNm3 = CStr(strData(C_商品T))
-            .mblnchkNm4Flag = CBool(strData(C_得意先F))
-            .mintchkNm4_X = CInt(strData(C_得意先T))
+            .mstrchkNm3 = CStr(strData(18))
+            .mblnchkNm4Flag = CBool(strData(19))
+            .mintchkNm4_X = CInt(strData(20))
             .mintchkNm4_Y = CInt(strData(21))
-            .mstrchkNm4 = CStr(strData(C_担当者T))
-            .mblnchkNm5Flag = CBool(strData(C_クラスF))
-            .mintchkNm5_X = CInt(strData(C_クラスT))
-            .mintchkNm5_Y = CInt(strData(C_委託F))
-            .mstrchkNm5 = CStr(strData(C_委託T))
-            .mblnchkNm6Flag = CBool(strData(C_レポートF))
-            .mintchkNm6_X = CInt(strData(C_レポートT))
-            .mintchkNm6_Y = CInt(strData(C_レジF))
-            .mstrchkNm6 = CStr(strData(C_レジT))
+            .mstrchkNm4 = CStr(strData(22))
+            .mblnchkNm5Flag = CBool(strData(23))
+            .mintchkNm5_X = CInt(strData(24))
+            .mintchkNm5_Y = CInt(strData(25))
+            .mstrchkNm5 = CStr(strData(26))
+            .mblnchkNm6Flag = CBool(strData(27))
+            .mintchkNm6_X = CInt(strData(28))
+            .mintchkNm6_Y = CInt(strData(29))
+            .mstrchkNm6 = CStr(strData(30))
         End With
 
     End Sub
@@ -967,8 +963,7 @@ Partial Public Class mFrmMT0810A
             .mintNnsMaxByte = CInt(strData(15))
             .mintCopyFlag = CInt(strData(16))
             .mstrMemo1 = strData(17)
-            ' C_商品T is the number 18, the Memo2 field.
-            .mstrMemo2 = strData(C_商品T)
+            .mstrMemo2 = strData(18)
 
         End With
 
@@ -1112,7 +1107,7 @@ Fnc_Exit:
         Dim strPath As String
         Dim intRtn As Integer
 
-        If gobjCommDB.FncGET_MSG(CInt(C_委託T), CInt(C_委託T)) = True Then
+        If gobjCommDB.FncGET_MSG(26, 26) = True Then
             gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
         End If
 
@@ -1121,7 +1116,7 @@ Fnc_Exit:
         '        2 : 拡張子間違い 
         '        9 : Ｆｉｌｅ書込失敗
 
-        gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+        gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
         gobjCommDB.mstrCSV_Write_Title = Replace(gHeaderTitle, "　", "") & "ＣＳＶ書出し"
         ' 1 means start from the folder used last time; otherwise the configured folder is used.
@@ -1143,10 +1138,10 @@ Fnc_Exit:
             If fncCSV_Write_Head() = True Then       'Ｈｅａｄｅｒ
                 If fncCSV_Write_Item() = True Then
 
-                    If gobjCommDB.FncGET_MSG(CInt(C_レポートF), CInt(C_レポートF)) = True Then
+                    If gobjCommDB.FncGET_MSG(27, 27) = True Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
                     End If
-                    gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                    gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                     ' The folder is remembered only after both the header and the items were
                     ' written.
                     gstrIniCSV_WRITE_PATHLast = gobjCommDB.mstrCSV_Write_Path
@@ -1154,22 +1149,22 @@ Fnc_Exit:
             End If
 
         ElseIf intRtn = 1 Then
-            If gobjCommDB.FncGET_MSG(C_F取消, C_F取消) = True Then
+            If gobjCommDB.FncGET_MSG(21, 21) = True Then
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
             End If
-            gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+            gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
         ElseIf intRtn = 2 Then
-            If gobjCommDB.FncGET_MSG(C_担当者T, C_担当者T) = True Then
+            If gobjCommDB.FncGET_MSG(22, 22) = True Then
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
             End If
-            gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+            gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
         Else
-            If gobjCommDB.FncGET_MSG(CInt(C_得意先T), CInt(C_得意先T)) = True Then
+            If gobjCommDB.FncGET_MSG(20, 20) = True Then
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
             End If
-            gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+            gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
         End If
 
@@ -1189,7 +1184,7 @@ Fnc_Exit:
             End If
 
         Else
-            If gobjCommDB.FncGET_MSG(CInt(C_得意先T), CInt(C_得意先T)) = True Then
+            If gobjCommDB.FncGET_MSG(20, 20) = True Then
                 MsgBox(gobjCommDB.mstrMsg_1)
             End If
             blnRtn = False
@@ -1212,7 +1207,7 @@ Fnc_Exit:
         If blnRtn = True Then
 
         Else
-            If gobjCommDB.FncGET_MSG(CInt(C_得意先T), CInt(C_得意先T)) = True Then
+            If gobjCommDB.FncGET_MSG(20, 20) = True Then
                 MsgBox(gobjCommDB.mstrMsg_1)
             End If
             blnRtn = False
@@ -1547,10 +1542,10 @@ Fnc_Exit:
         With gFrmプリント範囲
             If mblnFrmChg_Cancel = False Then
                 Select Case e
-                    Case 3
+                    Case C_年月F
                         gFrmプリント範囲.txtレポートFrom.Focus()
                         Sub日付設定処理()
-                    Case 27
+                    Case C_レポートF
                         intDD = CInt(.txtレポートFrom.Text)
                         ' And binds tighter than Or, so this accepts 1–28, or 99.
                         If intDD > 0 And intDD < 29 Or intDD = 99 Then
@@ -1638,7 +1633,7 @@ Fnc_Exit:
         If mblnFrmChg_Cancel = True Then Exit Sub
 
         Select Case e
-            Case 1
+            Case C_チェック1
                 With gFrmプリント範囲
                     If .chk1_1.Checked = False Then
                         .txt仕入先From.Text = "0"
@@ -1733,11 +1728,11 @@ Fnc_Exit:
 
 
             .CntFP.mcntFPintPbar(C_1) = 0
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.cntsubFP_Disp(6)
 
 
             .CntFP.mcntFPstrMsg = ""
-            .CntFP.cntsubFP_Disp(C_F印刷)
+            .CntFP.cntsubFP_Disp(5)
 
             Select Case e
                 Case C_F取消
@@ -1803,11 +1798,11 @@ Fnc_Exit:
                             gFrm買掛繰越.ShowDialog()
                         Else
                             ' 印刷対象データはありませんでした。デ－タチェックを行ってください。
-                            If gobjCommDB.FncGET_MSG(C_レジ, C_レジ) = True Then
+                            If gobjCommDB.FncGET_MSG(15, 15) = True Then
                                 gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
                             End If
 
-                            gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                            gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
                         End If
                     End If
@@ -2029,9 +2024,8 @@ Fnc_Exit:
         intKariDate = intSite Mod 100
 
         dtm = CDate(gFrmプリント範囲.txt日付From.Text)
-        ' C_レジF is used here only as the number 29. Days 30 and above become 99, meaning month
-        ' end; days 1–29 are kept.
-        If intKariDate > C_レジF Then intKariDate = 99
+        ' Days 30 and above become 99, meaning month end; days 1–29 are kept.
+        If intKariDate > 29 Then intKariDate = 99
 
         ' Site 0 means payment on the closing date itself.
         If intSite = 0 Then
@@ -2477,9 +2471,9 @@ Fnc_Exit:
                     .mudtKey.intS_DATE = intSDATE
 
                     .mudtKey.intTENPO = gintIni店舗
-                    ' C_得意先T is used here as the value 20. It marks the tax row, which shares DENP
-                    ' and SEQ with the balance row written with KUBN 0.
-                    .mudtKey.intKUBN = C_得意先T
+                    ' KUBN 20 marks the tax row, which shares DENP and SEQ with the balance row
+                    ' written with KUBN 0.
+                    .mudtKey.intKUBN = 20
                     .mudtKey.intSIIRE = intSiire
                     .mudtKey.intSEQ = gintMySEQ
                     .mudtKey.intDDATE = intSDATE  '計上日付　２回目の繰越時に計上日付がわからないため。。。
@@ -2535,28 +2529,28 @@ Fnc_Exit:
         intRtn = gobjCommDB.mintCSV_Write_Status
 
         If intRtn = 0 Then
-            If gobjCommDB.FncGET_MSG(CInt(C_レジF), CInt(C_レジF)) = True Then
+            If gobjCommDB.FncGET_MSG(29, 29) = True Then
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
             End If
-            gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+            gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
         ElseIf intRtn = 1 Then
-            If gobjCommDB.FncGET_MSG(CInt(C_F取消), CInt(C_F取消)) = True Then
+            If gobjCommDB.FncGET_MSG(21, 21) = True Then
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
             End If
-            gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+            gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
         ElseIf intRtn = 2 Then
-            If gobjCommDB.FncGET_MSG(CInt(C_クラスF), CInt(C_クラスF)) = True Then
+            If gobjCommDB.FncGET_MSG(23, 23) = True Then
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
             End If
-            gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+            gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
         Else
-            If gobjCommDB.FncGET_MSG(CInt(C_得意先T), CInt(C_得意先T)) = True Then
+            If gobjCommDB.FncGET_MSG(20, 20) = True Then
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
             End If
-            gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+            gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
         End If
 
         Return (intRtn)
@@ -2770,7 +2764,7 @@ Fnc_Exit:
 
             ' Both queries use table number 1, so their results are read from gudtOutTable_1.
             .gintDataTableNo = C_1
-            .gintBaraType = C_0  ' 基本　日付データーがない
+            .gintBaraType = C_基本  ' 基本　日付データーがない
             .gblnFrmDisp = False
 
             .gParaヒント(7).strHinto = " /* +INDEX(sitzt_idx_1) */ "
@@ -2839,7 +2833,7 @@ Fnc_Exit:
             .subPara_new()
 
             .gintDataTableNo = C_1
-            .gintBaraType = C_0  ' 基本　日付データーがない
+            .gintBaraType = C_基本  ' 基本　日付データーがない
             .gblnFrmDisp = False
             .gblnKAZanGetEDateIN = True
 
