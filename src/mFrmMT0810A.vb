@@ -18,9 +18,9 @@ Partial Public Class mFrmMT0810A
     Private serializer As New XmlSerializer(GetType(XmlData))
 
 
-    Private mdecRec_Cnt As Decimal = CDec(0)
-    Private mdecRec_Cnt_M As Decimal = CDec(0)
-    Private mdecRec_Cnt_T As Decimal = CDec(0)
+    Private mdecRec_Cnt As Decimal = 0
+    Private mdecRec_Cnt_M As Decimal = 0
+    Private mdecRec_Cnt_T As Decimal = 0
 
 
     Dim mTxtBox As NnsTextBox.NnsTextBox
@@ -640,7 +640,6 @@ Partial Public Class mFrmMT0810A
 
     Private Sub subXml_画面定義_Read()
         Dim rea As StreamReader
-        Dim tempXML As XmlData
 
         mstrXml画面定義_File = gstrAPL_PATH & mstr画面定義_File
 
@@ -650,7 +649,7 @@ Partial Public Class mFrmMT0810A
 
             Try
                 ' If the serializer returns Nothing, the empty structure is used instead.
-                mXml画面定義 = CType(If(serializer.Deserialize(rea), tempXML), XmlData)
+                mXml画面定義 = CType(serializer.Deserialize(rea), XmlData)
                 rea.Close()
 
                 subXml_to_項目Data()
@@ -872,27 +871,27 @@ Partial Public Class mFrmMT0810A
             .mblnchkNm1Flag = CBool(strData(7))
             .mintchkNm1_X = CInt(strData(8))
             .mintchkNm1_Y = CInt(strData(9))
-            .mstrchkNm1 = CStr(strData(10))
+            .mstrchkNm1 = strData(10)
             .mblnchkNm2Flag = CBool(strData(11))
             .mintchkNm2_X = CInt(strData(12))
             .mintchkNm2_Y = CInt(strData(13))
-            .mstrchkNm2 = CStr(strData(14))
+            .mstrchkNm2 = strData(14)
             .mblnchkNm3Flag = CBool(strData(15))
             .mintchkNm3_X = CInt(strData(16))
             .mintchkNm3_Y = CInt(strData(17))
-            .mstrchkNm3 = CStr(strData(18))
+            .mstrchkNm3 = strData(18)
             .mblnchkNm4Flag = CBool(strData(19))
             .mintchkNm4_X = CInt(strData(20))
             .mintchkNm4_Y = CInt(strData(21))
-            .mstrchkNm4 = CStr(strData(22))
+            .mstrchkNm4 = strData(22)
             .mblnchkNm5Flag = CBool(strData(23))
             .mintchkNm5_X = CInt(strData(24))
             .mintchkNm5_Y = CInt(strData(25))
-            .mstrchkNm5 = CStr(strData(26))
+            .mstrchkNm5 = strData(26)
             .mblnchkNm6Flag = CBool(strData(27))
             .mintchkNm6_X = CInt(strData(28))
             .mintchkNm6_Y = CInt(strData(29))
-            .mstrchkNm6 = CStr(strData(30))
+            .mstrchkNm6 = strData(30)
 
         End With
 
@@ -909,27 +908,27 @@ Partial Public Class mFrmMT0810A
             .mblnchkNm1Flag = CBool(strData(7))
             .mintchkNm1_X = CInt(strData(8))
             .mintchkNm1_Y = CInt(strData(9))
-            .mstrchkNm1 = CStr(strData(10))
+            .mstrchkNm1 = strData(10)
             .mblnchkNm2Flag = CBool(strData(11))
             .mintchkNm2_X = CInt(strData(12))
             .mintchkNm2_Y = CInt(strData(13))
-            .mstrchkNm2 = CStr(strData(14))
+            .mstrchkNm2 = strData(14)
             .mblnchkNm3Flag = CBool(strData(15))
             .mintchkNm3_X = CInt(strData(16))
             .mintchkNm3_Y = CInt(strData(17))
-            .mstrchkNm3 = CStr(strData(18))
+            .mstrchkNm3 = strData(18)
             .mblnchkNm4Flag = CBool(strData(19))
             .mintchkNm4_X = CInt(strData(20))
             .mintchkNm4_Y = CInt(strData(21))
-            .mstrchkNm4 = CStr(strData(22))
+            .mstrchkNm4 = strData(22)
             .mblnchkNm5Flag = CBool(strData(23))
             .mintchkNm5_X = CInt(strData(24))
             .mintchkNm5_Y = CInt(strData(25))
-            .mstrchkNm5 = CStr(strData(26))
+            .mstrchkNm5 = strData(26)
             .mblnchkNm6Flag = CBool(strData(27))
             .mintchkNm6_X = CInt(strData(28))
             .mintchkNm6_Y = CInt(strData(29))
-            .mstrchkNm6 = CStr(strData(30))
+            .mstrchkNm6 = strData(30)
         End With
 
     End Sub
@@ -1086,7 +1085,7 @@ Fnc_Exit:
     Private Function Fnc支払予定_Get(ByVal intSiire As Integer, ByVal intHdate As Integer) As Decimal
         Dim decRet As Decimal
         Dim intSDATE As Integer
-        decRet = CDec(0)
+        decRet = 0
         intSDATE = CInt(Replace(gFrmプリント範囲.txt日付From.Text, "/", ""))
 
 
@@ -1239,28 +1238,27 @@ Fnc_Exit:
         ' SIIRECD is the primary key. Rows.Find relies on it, and adding a second row for the same
         ' supplier raises ConstraintException, which is why every merge looks up the row first.
         column(0) = gdtbMain.Columns.Add("SIIRECD", GetType(Integer))
-        gdtbMain.Columns("SIIRECD").DefaultValue = CInt(0)
+        gdtbMain.Columns("SIIRECD").DefaultValue = 0
         gdtbMain.PrimaryKey = column
 
         gdtbMain.Columns.Add("SIIRENM", GetType(String))
         gdtbMain.Columns("SIIRENM").DefaultValue = ""
 
         gdtbMain.Columns.Add("ZENZAN", GetType(Decimal))
-        ' The Integer 0 default is converted to Decimal by the column type.
-        gdtbMain.Columns("ZENZAN").DefaultValue = CInt(0)
+        gdtbMain.Columns("ZENZAN").DefaultValue = 0
         gdtbMain.Columns.Add("SIIRE", GetType(Decimal))
-        gdtbMain.Columns("SIIRE").DefaultValue = CInt(0)
+        gdtbMain.Columns("SIIRE").DefaultValue = 0
         gdtbMain.Columns.Add("TAX", GetType(Decimal))
-        gdtbMain.Columns("TAX").DefaultValue = CInt(0)
+        gdtbMain.Columns("TAX").DefaultValue = 0
         gdtbMain.Columns.Add("HARAI", GetType(Decimal))
-        gdtbMain.Columns("HARAI").DefaultValue = CInt(0)
+        gdtbMain.Columns("HARAI").DefaultValue = 0
         gdtbMain.Columns.Add("OUTDKEI", GetType(Decimal))
-        gdtbMain.Columns("OUTDKEI").DefaultValue = CInt(0)
+        gdtbMain.Columns("OUTDKEI").DefaultValue = 0
 
         gdtbMain.Columns.Add("ADDTAX", GetType(Decimal))
-        gdtbMain.Columns("ADDTAX").DefaultValue = CInt(0)
+        gdtbMain.Columns("ADDTAX").DefaultValue = 0
         gdtbMain.Columns.Add("ZAN", GetType(Decimal))
-        gdtbMain.Columns("ZAN").DefaultValue = CInt(0)
+        gdtbMain.Columns("ZAN").DefaultValue = 0
 
 
     End Sub
@@ -1282,13 +1280,13 @@ Fnc_Exit:
             End If
         End With
 
-        row("ZENZAN") = CInt(0)
-        row("SIIRE") = CInt(0)
-        row("TAX") = CInt(0)
-        row("HARAI") = CInt(0)
-        row("OUTDKEI") = CInt(0)
-        row("ADDTAX") = CInt(0)
-        row("ZAN") = CInt(0)
+        row("ZENZAN") = 0
+        row("SIIRE") = 0
+        row("TAX") = 0
+        row("HARAI") = 0
+        row("OUTDKEI") = 0
+        row("ADDTAX") = 0
+        row("ZAN") = 0
 
         gdtbMain.Rows.Add(row)
     End Sub
@@ -1793,7 +1791,7 @@ Fnc_Exit:
                         sub問合せ実行処理()
                         ' mdecRec_Cnt is set to 1 only when slip data was read. It is 0 after
                         ' subErr_Syori or a failed query, and only a positive value opens the review screen.
-                        If (mdecRec_Cnt > CDec(0)) Then
+                        If mdecRec_Cnt > 0 Then
                             gFrm買掛繰越.dgv1.DataSource = gdtbMain
                             gFrm買掛繰越.ShowDialog()
                         Else
@@ -1837,7 +1835,6 @@ Fnc_Exit:
 
                 ' No suppliers in range: the run is logged and refused.
                 If mdecRec_Cnt = 0 Then
-                    mdecRec_Cnt = CDec(0)
                     blnRet = False
                     gobjCommDB.psbログ出力(gstrPGMID & ", " & "対象仕入先はありませんでした。")
 
@@ -2029,7 +2026,7 @@ Fnc_Exit:
 
         ' Site 0 means payment on the closing date itself.
         If intSite = 0 Then
-            intRet = CInt((Replace(gFrmプリント範囲.txt日付From.Text, "/", "")))
+            intRet = CInt(Replace(gFrmプリント範囲.txt日付From.Text, "/", ""))
         Else
             dtm = dtm.AddMonths(intAdd月数)
             If intKariDate = 99 Then
@@ -2464,7 +2461,7 @@ Fnc_Exit:
 
             If .Fnc買掛繰越(C_0) = True Then
                 ' ＩＮＳＥＲＴ 仕入残 、ADD税関連　
-                If CDec(rowFind("ADDTAX")) <> CDec(0) Then
+                If CDec(rowFind("ADDTAX")) <> 0 Then
 
                     .subSITZT_Work_clear()
                     .mintKaisya = gintIni会社
@@ -2478,7 +2475,7 @@ Fnc_Exit:
                     .mudtKey.intSEQ = gintMySEQ
                     .mudtKey.intDDATE = intSDATE  '計上日付　２回目の繰越時に計上日付がわからないため。。。
                     .mudtKey.intDENP = gintMyGyo
-                    .mudtT.decTAXKIN = CDec(CLng(rowFind("ADDTAX")))
+                    .mudtT.decTAXKIN = CLng(rowFind("ADDTAX"))
 
                     .mlngTANTO = CInt(gFrmプリント範囲.CntHP.mcntHP_NAME(C_8))
                     .mintTNMTNO = gintIni端末
@@ -2626,11 +2623,11 @@ Fnc_Exit:
                             ' If the carry-over or slip queries fail, the review table is emptied
                             ' and the count is 0, so the review screen does not open.
                             gdtbMain.Clear() ' ＥＲＲ
-                            mdecRec_Cnt = CDec(0)
+                            mdecRec_Cnt = 0
                         End If
                     Else
                         gdtbMain.Clear() ' ＥＲＲ
-                        mdecRec_Cnt = CDec(0)
+                        mdecRec_Cnt = 0
                     End If
                 Else
                     Call subErr_Syori()
@@ -2663,7 +2660,7 @@ Fnc_Exit:
 
             ' Zero means an error or no data; message 15 is shown and focus returns to the first
             ' editable field.
-            If mdecRec_Cnt = CDec(0) Then
+            If mdecRec_Cnt = 0 Then
                 If gobjCommDB.FncGET_MSG(15, 15) = True Then
                     MsgBox(gobjCommDB.mstrMsg_1)
                 End If
@@ -2861,7 +2858,7 @@ Fnc_Exit:
             .ShowDialog()
 
             If .gblnCancel = False Then
-                mdecRec_Cnt = CDec(1)   ' 1以上なら何でももいい。
+                mdecRec_Cnt = 1   ' 1以上なら何でももいい。
 
                 sub伝票前日まで取得_1()      '請求単位消費税データー単位
             Else
@@ -2898,7 +2895,7 @@ Fnc_Exit:
     Private Sub subErr_Syori()
 
         MsgBox("エラーが発生しましたので、処理を中止してください。")
-        mdecRec_Cnt = CDec(0)
+        mdecRec_Cnt = 0
         With gFrmプリント範囲
             .CntFP.mcntFPintPbar(C_1) = 0
             .CntFP.cntsubFP_Disp(6)
