@@ -375,13 +375,9 @@ Partial Public Class mFrmMT0810A
         Dim WDT As Integer = CInt(Format(Now, "dd"))
         Dim intRec As Integer
 
-        Dim g_Frm買掛繰越 As Frm買掛繰越
-        Dim g_Frmプリント範囲 As Frmプリント範囲.mFrmプリント範囲
-
         If Me.IsDisposed Then Exit Sub
-        g_Frm買掛繰越 = gFrm買掛繰越
 
-        With g_Frm買掛繰越
+        With gFrm買掛繰越
             .CntHP.mcntHP_Init()
             .CntHP.mcntHP_NAME(C_0) = "買 掛 繰 越 実 行"
             .CntHP.mcntHP_Disp()
@@ -404,52 +400,51 @@ Partial Public Class mFrmMT0810A
             .CntFP.mcntFPcolFColor(C_F実行) = Color.Black
             .CntFP.cntsubFP_Disp(1)
 
-            AddHandler g_Frm買掛繰越.Frm買掛繰越_Out, AddressOf Frm買掛繰越_out
+            AddHandler gFrm買掛繰越.Frm買掛繰越_Out, AddressOf Frm買掛繰越_out
         End With
 
         mblnFrmChg_Cancel = True
 
 
-        g_Frmプリント範囲 = gFrmプリント範囲
 
-        AddHandler g_Frmプリント範囲.Frmプリント範囲_ShownGo, AddressOf gFrmプリント範囲_ShownGo
+        AddHandler gFrmプリント範囲.Frmプリント範囲_ShownGo, AddressOf gFrmプリント範囲_ShownGo
 
-        AddHandler g_Frmプリント範囲.Frmプリント範囲_Disp_New_Go, AddressOf gFrmプリント範囲_Disp_New_Go
-        AddHandler g_Frmプリント範囲.Frmプリント範囲_Out, AddressOf gFrmプリント範囲_Out
-        AddHandler g_Frmプリント範囲.Frmプリント範囲_TxtIn, AddressOf gFrmプリント範囲_TxtIn
-        AddHandler g_Frmプリント範囲.Frmプリント範囲_Txtchg, AddressOf gFrmプリント範囲_TxtChg
+        AddHandler gFrmプリント範囲.Frmプリント範囲_Disp_New_Go, AddressOf gFrmプリント範囲_Disp_New_Go
+        AddHandler gFrmプリント範囲.Frmプリント範囲_Out, AddressOf gFrmプリント範囲_Out
+        AddHandler gFrmプリント範囲.Frmプリント範囲_TxtIn, AddressOf gFrmプリント範囲_TxtIn
+        AddHandler gFrmプリント範囲.Frmプリント範囲_Txtchg, AddressOf gFrmプリント範囲_TxtChg
 
-        AddHandler g_Frmプリント範囲.Frmプリント範囲_Rbn1Chg, AddressOf gFrmプリント範囲_Rbn1Chg
-        AddHandler g_Frmプリント範囲.Frmプリント範囲_Rbn2Chg, AddressOf gFrmプリント範囲_Rbn2Chg
+        AddHandler gFrmプリント範囲.Frmプリント範囲_Rbn1Chg, AddressOf gFrmプリント範囲_Rbn1Chg
+        AddHandler gFrmプリント範囲.Frmプリント範囲_Rbn2Chg, AddressOf gFrmプリント範囲_Rbn2Chg
 
-        AddHandler g_Frmプリント範囲.Frmプリント範囲_Rbn3Chg, AddressOf gFrmプリント範囲_Rbn3Chg
-        AddHandler g_Frmプリント範囲.Frmプリント範囲_Chk1Chg, AddressOf gFrmプリント範囲_Chk1Chg
-        AddHandler g_Frmプリント範囲.Frmプリント範囲_Chk2chg, AddressOf gFrmプリント範囲_Chk2Chg
+        AddHandler gFrmプリント範囲.Frmプリント範囲_Rbn3Chg, AddressOf gFrmプリント範囲_Rbn3Chg
+        AddHandler gFrmプリント範囲.Frmプリント範囲_Chk1Chg, AddressOf gFrmプリント範囲_Chk1Chg
+        AddHandler gFrmプリント範囲.Frmプリント範囲_Chk2chg, AddressOf gFrmプリント範囲_Chk2Chg
 
-        g_Frmプリント範囲.mstr画面定義_File = mstr画面定義_File
+        gFrmプリント範囲.mstr画面定義_File = mstr画面定義_File
 
 
-        ReDim g_Frmプリント範囲.gudtCommandData(UBound(gudtCommandData) + 1)
-        g_Frmプリント範囲.gudtCommandData = gudtCommandData
+        ReDim gFrmプリント範囲.gudtCommandData(UBound(gudtCommandData) + 1)
+        gFrmプリント範囲.gudtCommandData = gudtCommandData
 
-        ReDim g_Frmプリント範囲.gudtチェックボックス項目Data(UBound(gudtチェックボックス項目Data) + 1)
-        g_Frmプリント範囲.gudtチェックボックス項目Data = gudtチェックボックス項目Data
+        ReDim gFrmプリント範囲.gudtチェックボックス項目Data(UBound(gudtチェックボックス項目Data) + 1)
+        gFrmプリント範囲.gudtチェックボックス項目Data = gudtチェックボックス項目Data
 
-        ReDim g_Frmプリント範囲.gudtラジオボックス項目Data(UBound(gudtラジオボックス項目Data) + 1)
-        g_Frmプリント範囲.gudtラジオボックス項目Data = gudtラジオボックス項目Data
+        ReDim gFrmプリント範囲.gudtラジオボックス項目Data(UBound(gudtラジオボックス項目Data) + 1)
+        gFrmプリント範囲.gudtラジオボックス項目Data = gudtラジオボックス項目Data
 
-        ReDim g_Frmプリント範囲.gudt項目Data(UBound(gudt項目Data) + 1)
+        ReDim gFrmプリント範囲.gudt項目Data(UBound(gudt項目Data) + 1)
 
-        g_Frmプリント範囲.gudt項目Data = gudt項目Data
+        gFrmプリント範囲.gudt項目Data = gudt項目Data
 
 
         ' The window title comes from item 0's Memo1 with trailing spaces trimmed. Full- and
         ' half-width spaces are removed for the caption text.
         gHeaderTitle = gudt項目Data(C_0).mstrMemo1.TrimEnd()
 
-        g_Frmプリント範囲.Text = gstrPGMID & Replace(Replace(gHeaderTitle, "　", ""), " ", "")
+        gFrmプリント範囲.Text = gstrPGMID & Replace(Replace(gHeaderTitle, "　", ""), " ", "")
 
-        With g_Frmプリント範囲
+        With gFrmプリント範囲
             .CntHP.mcntHP_Init()
             .CntHP.mcntHP_NAME(C_0) = gHeaderTitle
             .CntHP.mcntHP_NAME(C_1) = gstrName
@@ -590,12 +585,10 @@ Partial Public Class mFrmMT0810A
 #Region "機能が押された時の処理"
 
     Private Sub subCommand_処理()
-        Dim g_Frmプリント範囲 As Frmプリント範囲.mFrmプリント範囲
         Dim intIdx As Integer
 
-        g_Frmプリント範囲 = gFrmプリント範囲
         intIdx = 2
-        With g_Frmプリント範囲
+        With gFrmプリント範囲
             If .gudtラジオボックス項目Data(intIdx).mintFlag = 1 Then
                 ' In VB an empty string compares equal to Nothing, so no command-line argument
                 ' also selects option 6.
@@ -796,10 +789,8 @@ Partial Public Class mFrmMT0810A
     ''' </summary>
     Private Sub subＣｏｍｍａｎｄ項目定義変換処理(ByVal strData() As String)
         Dim intI As Integer
-        Dim intJ As Integer
 
-        intJ = LBound(strData)
-        For intI = intJ To UBound(strData)
+        For intI = LBound(strData) To UBound(strData)
             Select Case intI
                 Case 0
                     gudtCommandData(1).mstrConnand = strData(0)
@@ -1467,9 +1458,7 @@ Fnc_Exit:
 
 #Region "画面表示時処理"
     Public Sub gFrmプリント範囲_ShownGo()
-        Dim g_Frmプリント範囲 As Frmプリント範囲.mFrmプリント範囲
-        g_Frmプリント範囲 = gFrmプリント範囲
-        With g_Frmプリント範囲
+        With gFrmプリント範囲
         End With
     End Sub
 #End Region
@@ -1478,43 +1467,41 @@ Fnc_Exit:
     Public Sub gFrmプリント範囲_Disp_New_Go()
         Dim intWDate As Integer
 
-        Dim g_Frmプリント範囲 As Frmプリント範囲.mFrmプリント範囲
-        g_Frmプリント範囲 = gFrmプリント範囲
         ' 99999 means stores are chosen by gintSyoiTenpo: 0 locks the fields, 1 fixes them to this
         ' store, 2 lets staff pick. Other values leave the controls as they are.
         If gintIni処理店舗 = 99999 Then
             Select Case gintSyoiTenpo
                 Case 0
-                    g_Frmプリント範囲.txt店舗From.Enabled = False
-                    g_Frmプリント範囲.txt店舗To.Enabled = False
-                    g_Frmプリント範囲.cbo店舗From.Visible = False
-                    g_Frmプリント範囲.cbo店舗To.Visible = False
+                    gFrmプリント範囲.txt店舗From.Enabled = False
+                    gFrmプリント範囲.txt店舗To.Enabled = False
+                    gFrmプリント範囲.cbo店舗From.Visible = False
+                    gFrmプリント範囲.cbo店舗To.Visible = False
                 Case 1
-                    g_Frmプリント範囲.txt店舗From.Text = Format(gintIni店舗, "0")
-                    g_Frmプリント範囲.txt店舗To.Text = Format(gintIni店舗, "0")
-                    g_Frmプリント範囲.txt店舗From.Enabled = False
-                    g_Frmプリント範囲.txt店舗To.Enabled = False
-                    g_Frmプリント範囲.cbo店舗From.Visible = False
-                    g_Frmプリント範囲.cbo店舗To.Visible = False
+                    gFrmプリント範囲.txt店舗From.Text = Format(gintIni店舗, "0")
+                    gFrmプリント範囲.txt店舗To.Text = Format(gintIni店舗, "0")
+                    gFrmプリント範囲.txt店舗From.Enabled = False
+                    gFrmプリント範囲.txt店舗To.Enabled = False
+                    gFrmプリント範囲.cbo店舗From.Visible = False
+                    gFrmプリント範囲.cbo店舗To.Visible = False
                 Case 2
-                    g_Frmプリント範囲.txt店舗From.Enabled = True
-                    g_Frmプリント範囲.txt店舗To.Enabled = True
-                    g_Frmプリント範囲.cbo店舗From.Visible = True
-                    g_Frmプリント範囲.cbo店舗To.Visible = True
+                    gFrmプリント範囲.txt店舗From.Enabled = True
+                    gFrmプリント範囲.txt店舗To.Enabled = True
+                    gFrmプリント範囲.cbo店舗From.Visible = True
+                    gFrmプリント範囲.cbo店舗To.Visible = True
 
             End Select
 
         End If
 
-        intWDate = CInt(g_Frmプリント範囲.txtレポートFrom.Text)
+        intWDate = CInt(gFrmプリント範囲.txtレポートFrom.Text)
 
         subTxT日付From_Set(intWDate)
 
         ' The dates are derived from the base month and closing day, not typed.
-        g_Frmプリント範囲.txt日付From.Visible = False
-        g_Frmプリント範囲.cbo日付From.Visible = False
-        g_Frmプリント範囲.txt日付To.Enabled = False
-        g_Frmプリント範囲.cbo日付To.Visible = False
+        gFrmプリント範囲.txt日付From.Visible = False
+        gFrmプリント範囲.cbo日付From.Visible = False
+        gFrmプリント範囲.txt日付To.Enabled = False
+        gFrmプリント範囲.cbo日付To.Visible = False
 
         ' This then rebuilds both dates from the base month field rather than today's month.
         Sub日付設定処理()
@@ -1710,7 +1697,6 @@ Fnc_Exit:
         Dim cnt As mFrmRptPrint
         Dim intRtn As Integer
 
-        Dim g_Frmプリント範囲 As Frmプリント範囲.mFrmプリント範囲
         Dim frmSet As FrmMT0810A_設定
 
 
@@ -1721,8 +1707,7 @@ Fnc_Exit:
         ' this code's own edits from triggering them; it is reset at the end.
         mblnFrmChg_Cancel = True
 
-        g_Frmプリント範囲 = gFrmプリント範囲
-        With g_Frmプリント範囲
+        With gFrmプリント範囲
 
 
             .CntFP.mcntFPintPbar(C_1) = 0
@@ -1736,8 +1721,7 @@ Fnc_Exit:
                 Case C_F取消
 
 
-                    g_Frmプリント範囲 = gFrmプリント範囲
-                    With g_Frmプリント範囲
+                    With gFrmプリント範囲
                         mintTenpo_S = CInt(.txt店舗From.Text)
                         mintTENPO_E = CInt(.txt店舗To.Text)
 
@@ -1819,14 +1803,12 @@ Fnc_Exit:
         Dim blnRet As Boolean
         Dim intSTCD As Integer
         Dim intEDCD As Integer
-        Dim STR_NM As String
 
         blnRet = True
 
         ' Empty or non-numeric supplier text raises an exception at CInt.
         intSTCD = CInt(gFrmプリント範囲.txt仕入先From.Text)
         intEDCD = CInt(gFrmプリント範囲.txt仕入先To.Text)
-        STR_NM = Replace(gFrmプリント範囲.lbl仕入先.Text, "*", "")
 
         With gobjSiire
             .mintKAISYA = gintIni会社
@@ -1964,7 +1946,6 @@ Fnc_Exit:
 
     End Sub
     Private Sub sub消費税率の取得(ByVal intDate As Integer)
-        Dim decTax As Decimal
 
         With gobjTaxMF
             .mintKAISYA = gintIni会社
@@ -1973,11 +1954,10 @@ Fnc_Exit:
             ' Dates before ZDATE use RITU1; ZDATE and later use RITU2. Tax master code 1 is always
             ' used.
             If intDate < .mintZDATE Then
-                decTax = .mdecRITU1
+                gdecTax = .mdecRITU1
             Else
-                decTax = .mdecRITU2
+                gdecTax = .mdecRITU2
             End If
-            gdecTax = decTax
         End With
     End Sub
 
@@ -2043,11 +2023,8 @@ Fnc_Exit:
 
 #Region " 売掛明細共通項目作成処理 "
     Private Sub sub買掛売掛明細_共通項目作成()
-        Dim g_Frm買掛売掛明細 As Frm買掛売掛明細.mFrm買掛売掛明細
 
-        g_Frm買掛売掛明細 = gFrm買掛売掛明細
-
-        With g_Frm買掛売掛明細
+        With gFrm買掛売掛明細
 
             .gParaヒント(4).strHinto = " /*+ INDEX(urtzm urtzm_idx_1) */ "
 
@@ -2084,7 +2061,6 @@ Fnc_Exit:
     Private Sub Sub繰越取消_main()
 
         Dim gR_Result As DialogResult
-        Dim strMSGNO As String
         Const strMSG1 = "上記条件以降の「買掛繰越」を取消していいですか。？？？"
         Const cstrMsgTitle As String = "買掛繰越取消"
 
@@ -2565,14 +2541,10 @@ Fnc_Exit:
         Dim dr As DataRowView
         Dim table_Copy As DataTable
 
-        Dim g_Frmプリント範囲 As Frmプリント範囲.mFrmプリント範囲
-
         strSOR1 = " SIIRECD  "
         mintStepCo = 1
 
-        g_Frmプリント範囲 = gFrmプリント範囲
-
-        With g_Frmプリント範囲
+        With gFrmプリント範囲
             If gobjCommDB.FncGET_MSG(37, 37) = True Then
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
             End If
@@ -2683,13 +2655,9 @@ Fnc_Exit:
         Dim blnRet As Boolean
         Dim intI As Integer
 
-        Dim g_Frm買掛売掛明細 As Frm買掛売掛明細.mFrm買掛売掛明細
-
-        g_Frm買掛売掛明細 = gFrm買掛売掛明細
-
         blnRet = True
 
-        With g_Frm買掛売掛明細
+        With gFrm買掛売掛明細
 
             .gobjCommDB = gobjCommDB
             ' All suppliers are inserted under one transaction. The first failure stops the loop
@@ -2750,12 +2718,9 @@ Fnc_Exit:
     ''' </summary>
     Private Function Fnc前繰越取得() As Boolean
         Dim blnRet As Boolean
-        Dim g_Frm買掛売掛明細 As Frm買掛売掛明細.mFrm買掛売掛明細
-
-        g_Frm買掛売掛明細 = gFrm買掛売掛明細
 
         blnRet = True
-        With g_Frm買掛売掛明細
+        With gFrm買掛売掛明細
 
             .subPara_new()
 
@@ -2820,12 +2785,9 @@ Fnc_Exit:
     ''' </summary>
     Private Function Fnc買掛取得() As Boolean
         Dim blnRet As Boolean
-        Dim g_Frm買掛売掛明細 As Frm買掛売掛明細.mFrm買掛売掛明細
-
-        g_Frm買掛売掛明細 = gFrm買掛売掛明細
 
         blnRet = True
-        With g_Frm買掛売掛明細
+        With gFrm買掛売掛明細
 
             .subPara_new()
 
