@@ -10,7 +10,7 @@ Public Class Frm買掛繰越
     ''' <param name="e">このイベントのデータを格納している KeyEventArgs</param>
     ''' <remarks></remarks>
     ''' -----------------------------------------------------------------------------
-    Private Sub mFrmMT0810A_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub Frm買掛繰越_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         '各フォームでのファンクションキー制限
 

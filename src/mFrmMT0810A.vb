@@ -371,7 +371,7 @@ Partial Public Class mFrmMT0810A
 #End Region
 
 #Region "Form SHOWN 処理"
-    Private Sub FrmMT0810A_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub mFrmMT0810A_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim WDT As Integer = CInt(Format(Now, "dd"))
         Dim intRec As Integer
 
@@ -671,7 +671,7 @@ Partial Public Class mFrmMT0810A
     ''' file, so changes here only affect installations without one.
     ''' </summary>
     Private Sub subXML_NoFile()
-        Dim rea As StreamWriter
+        Dim wri As StreamWriter
         ' This header line documents the field order of every item record below.
         mXml画面定義.Xml名称 = "Dummy,Name              ,Flag,Key,PosX,PosY,Inde,Tabs,Home,Order,Note,NoteContents          ,ToTxtFlag,InitFrom,     InitTo       ,NnsMaxByte,CopyFlag,Memo1                                                      ,Meno2             ,"
         mXml画面定義.Xmlタイトル = "Use   ,             ,0001,000,0000,0000,0000,0000,0999,00000,0000,                      ,000000000,0000000000000,0000000000000,0000000000,00000000,買掛繰越(締日処理)     　                               ,                  ,"
@@ -707,9 +707,9 @@ Partial Public Class mFrmMT0810A
 
         ' The file is overwritten, not appended, and is written in Shift_JIS like the reader
         ' expects.
-        rea = New StreamWriter(mstrXml画面定義_File, False, Shift_JIS)
-        serializer.Serialize(rea, mXml画面定義)
-        rea.Close()
+        wri = New StreamWriter(mstrXml画面定義_File, False, Shift_JIS)
+        serializer.Serialize(wri, mXml画面定義)
+        wri.Close()
 
     End Sub
 
@@ -2105,7 +2105,7 @@ Fnc_Exit:
 
                             ' Cancel deletes over the whole store range in one call, instead of
                             ' store by store as the carry-forward run does.
-                            If Fnc売掛更新以後データ削除_All(intSiire) = True Then
+                            If Fnc買掛更新以後データ削除_All(intSiire) = True Then
                             Else
                                 blnRet = False
                                 Exit For
@@ -2212,7 +2212,7 @@ Fnc_Exit:
                 ' Per supplier, the order is: delete from the closing date on, write the other
                 ' stores' rows, write the own-store totals, then write the payment schedule. The
                 ' delete runs first so it cannot remove rows written in the same pass.
-                If Fnc売掛更新以後データ削除(intSiire) = True Then
+                If Fnc買掛更新以後データ削除(intSiire) = True Then
                     If Fnc店舗０繰越(intI, intSiire) = True Then
                         If Fnc自店繰越(intSiire) = True Then
                             If Fnc買掛支払予定(intI) = True Then
@@ -2251,7 +2251,7 @@ Fnc_Exit:
         Return (blnRet)
     End Function
 
-    Private Function Fnc売掛更新以後データ削除_All(ByVal intSiire As Integer) As Boolean
+    Private Function Fnc買掛更新以後データ削除_All(ByVal intSiire As Integer) As Boolean
         Dim blnRet As Boolean
 
         Dim intSDATE As Integer
@@ -2293,7 +2293,7 @@ Fnc_Exit:
 
         Return (blnRet)
     End Function
-    Private Function Fnc売掛更新以後データ削除(ByVal intSiire As Integer) As Boolean
+    Private Function Fnc買掛更新以後データ削除(ByVal intSiire As Integer) As Boolean
         Dim blnRet As Boolean
 
         Dim intSDATE As Integer
