@@ -1,4 +1,4 @@
-''' <summary>Issue 5: the carry-forward run from the review screen, its cancel, and the log.</summary>
+''' <summary>The carry-forward run from the review screen, its cancel, and the log.</summary>
 Public Class CarryForwardTests
     Inherits ProgramTest
 

@@ -1,6 +1,6 @@
 Imports Range = Frmプリント範囲.mFrmプリント範囲
 
-''' <summary>Issue 4: F12 抽出, the target suppliers, their balances and the review screen.</summary>
+''' <summary>F12 抽出, the target suppliers, their balances and the review screen.</summary>
 Public Class ExtractTests
     Inherits ProgramTest
 

@@ -1,6 +1,6 @@
 Imports Range = Frmプリント範囲.mFrmプリント範囲
 
-''' <summary>Issue 3: the range entry screen as mFrmMT0810A configures it and handles its events.</summary>
+''' <summary>The range entry screen as mFrmMT0810A configures it and handles its events.</summary>
 Public Class RangeScreenTests
     Inherits ProgramTest
 

@@ -1,4 +1,4 @@
-''' <summary>Issue 2: start, screen definition, a start that cannot go on, and F1 終了.</summary>
+''' <summary>Start, screen definition, a start that cannot go on, and F1 終了.</summary>
 Public Class StartTests
     Inherits ProgramTest
 
