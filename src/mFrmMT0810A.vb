@@ -587,7 +587,7 @@ Partial Public Class mFrmMT0810A
     Private Sub subCommand_処理()
         Dim intIdx As Integer
 
-        intIdx = 2
+        intIdx = C_ラジオ2
         With gFrmプリント範囲
             If .gudtラジオボックス項目Data(intIdx).mintFlag = 1 Then
                 ' In VB an empty string compares equal to Nothing, so no command-line argument
